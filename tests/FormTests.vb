@@ -89,6 +89,17 @@ Public Class FormTests
         Drop("PictureBox1_DragDrop", MakeImage(w, h))
     End Sub
 
+    ''' <summary>A typed width or height: the key press tells Form1 which box drives.</summary>
+    Private Sub SetWidth(w As Integer)
+        f.ty = 1
+        f.Yokox.Value = w
+    End Sub
+
+    Private Sub SetHeight(h As Integer)
+        f.ty = 2
+        f.Tatey.Value = h
+    End Sub
+
     Private Function Shown() As Size
         Return New Size(CInt(f.Yokox.Value), CInt(f.Tatey.Value))
     End Function
@@ -166,25 +177,21 @@ Public Class FormTests
     <Fact>
     Public Sub SizeBoxes()
         Load(400, 100)
-        f.ty = 1
-        f.Yokox.Value = 200
+        SetWidth(200)
         Assert.Equal(New Size(200, 50), Shown())
         Assert.Equal(New Size(200, 50), f.PictureBox2.Image.Size)
-        f.ty = 2
-        f.Tatey.Value = 60
+        SetHeight(60)
         Assert.Equal(New Size(240, 60), Shown())
         Assert.Equal(New Size(240, 60), f.PictureBox2.Image.Size)
         ' Locked, nothing goes below the smallest size that keeps the ratio.
-        f.ty = 1
-        f.Yokox.Value = 20
+        SetWidth(20)
         Assert.Equal(New Size(32, 8), Shown())
         Assert.Equal(New Size(32, 8), f.PictureBox2.Image.Size)
         ' Unlocked, each box drives its own side only.
         f.CheckBox1.Checked = False
-        f.Yokox.Value = 100
+        SetWidth(100)
         Assert.Equal(New Size(100, 8), Shown())
-        f.ty = 2
-        f.Tatey.Value = 50
+        SetHeight(50)
         Assert.Equal(New Size(100, 50), Shown())
         Assert.Equal(New Size(100, 50), f.PictureBox2.Image.Size)
     End Sub
@@ -248,10 +255,8 @@ Public Class FormTests
     Public Sub RatioLockDerivesTheSizeAgain()
         Load(400, 300)
         f.CheckBox1.Checked = False
-        f.ty = 1
-        f.Yokox.Value = 200
-        f.ty = 2
-        f.Tatey.Value = 200
+        SetWidth(200)
+        SetHeight(200)
         f.CheckBox1.Checked = True
         Raise("CheckBox1_MouseUp", Mouse(1, 1))
         Assert.Equal(New Size(266, 200), Shown())
@@ -264,8 +269,7 @@ Public Class FormTests
     <Fact>
     Public Sub OriginalBringsBackTheLoadedImage()
         Load(400, 300)
-        f.ty = 1
-        f.Yokox.Value = 200
+        SetWidth(200)
         Raise("Label3_Click")
         Assert.Equal(New Size(400, 300), Shown())
         Assert.Equal(New Size(400, 300), f.PictureBox2.Size)
@@ -276,8 +280,7 @@ Public Class FormTests
     <Fact>
     Public Sub QualityMovesTheCheckAndRedraws()
         Load(8, 8)
-        f.ty = 1
-        f.Yokox.Value = 64
+        SetWidth(64)
         f.Situ1.PerformClick()
         Assert.True(f.Situ1.Checked AndAlso Not f.Situ2.Checked AndAlso Not f.Situ3.Checked)
         Assert.Equal(New Size(64, 64), f.PictureBox2.Size)
@@ -294,8 +297,7 @@ Public Class FormTests
     <Fact>
     Public Sub SaveWritesTheFormatOfTheExtension()
         Load(400, 300)
-        f.ty = 1
-        f.Yokox.Value = 200
+        SetWidth(200)
         For Each kind In {(".png", ImageFormat.Png), (".JPG", ImageFormat.Jpeg), (".bmp", ImageFormat.Bmp), (".txt", Nothing)}
             Dim p = Path.Combine(Path.GetTempPath(), "kakusyuku-saved" & kind.Item1)
             File.Delete(p)
@@ -317,8 +319,7 @@ Public Class FormTests
     <Fact>
     Public Sub CopyTakesTheShownSize()
         Load(400, 300)
-        f.ty = 1
-        f.Yokox.Value = 200
+        SetWidth(200)
         f.Gzcopy.PerformClick()
         Assert.Equal(New Size(200, 150), f.PictureBox3.Image.Size)
         Assert.True(f.Setumei.Visible)
