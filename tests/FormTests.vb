@@ -235,6 +235,12 @@ Public Class FormTests
     <Fact>
     Public Sub ArrowKeysAndWheel()
         Load(400, 300)
+        ' The program's message loop offers each key to PreProcessMessage first, where the arrows
+        ' would move the focus away; the test's own pumping skips that step.
+        For Each k In {Keys.Left, Keys.Right, Keys.Up, Keys.Down}
+            Assert.False(f.ButtonEx1.PreProcessMessage(New Message With {.HWnd = f.ButtonEx1.Handle, .Msg = &H100, .WParam = New IntPtr(k)}))
+        Next
+        Assert.True(f.ButtonEx1.Focused)
         Xdo("key Down")
         Assert.Equal(New Size(401, 301), Shown())
         f.CheckBox1.Checked = False
