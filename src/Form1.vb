@@ -484,6 +484,7 @@ Public Class Form1
         PictureBox2.SizeMode = PictureBoxSizeMode.AutoSize
         ' Only the first dropped file is used.
         Dim fn As String() = CType(e.Data.GetData(DataFormats.FileDrop), String())
+        PictureBox1.Visible = True
         Using fs As New FileStream(fn(0), FileMode.Open, FileAccess.Read)
             PictureBox1.Image = Image.FromStream(fs)
             fn = Nothing
@@ -984,6 +985,7 @@ Public Class Form1
             Dim stream As Stream = OpenFileDialog1.OpenFile
             If filename.Contains("bmp") OrElse filename.Contains("jpg") OrElse filename.Contains("jpeg") OrElse filename.Contains("png") OrElse filename.Contains("gif") Then
                 PictureBox2.SizeMode = PictureBoxSizeMode.AutoSize
+                PictureBox1.Visible = True
                 PictureBox1.Image = Image.FromStream(stream)
                 Sikaku.Visible = False
                 yoko = PictureBox1.Width

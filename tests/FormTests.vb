@@ -137,6 +137,7 @@ Public Class FormTests
 
     <Fact>
     Public Sub OpenDialogLoadsTheChosenFile()
+        Load(400, 300)
         Dim p = MakeImage(120, 90)
         OnDialog(Sub() f.Gzyomi.PerformClick(), Sub(dialog)
                                                      Xdo("type --delay 20 " & p, False)
@@ -160,6 +161,7 @@ Public Class FormTests
 
     <Fact>
     Public Sub DropOnTheResultTakesTheFirstFile()
+        Load(400, 300)
         Drop("PictureBox2_DragDrop", MakeImage(120, 80), MakeImage(400, 300))
         Assert.Equal(New Size(120, 80), Shown())
         Assert.Equal("120×80", f.Gzsize.Text)
