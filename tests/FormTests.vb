@@ -105,9 +105,11 @@ Public Class FormTests
     End Function
 
     ''' <summary>The sound that Form1 just started must load: the program plays it on a pool thread,
-    ''' where a missing file ends the program, and the test host lets such a failure pass.</summary>
+    ''' where a missing file ends the program, and the test host lets such a failure pass. A player
+    ''' of its own loads the same file, as Form1's player is still loading it on that thread.</summary>
     Private Sub SoundLoads()
-        CType(GetType(kakusyuku.Form1).GetField("player", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), Media.SoundPlayer).Load()
+        Dim played = CType(GetType(kakusyuku.Form1).GetField("player", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), Media.SoundPlayer)
+        Call New Media.SoundPlayer(played.SoundLocation).Load()
     End Sub
 
     Private Shared Function Pixels(img As Image) As String
