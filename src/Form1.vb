@@ -486,7 +486,16 @@ Public Class Form1
         Dim fn As String() = CType(e.Data.GetData(DataFormats.FileDrop), String())
         PictureBox1.Visible = True
         Using fs As New FileStream(fn(0), FileMode.Open, FileAccess.Read)
-            PictureBox1.Image = Image.FromStream(fs)
+            ' The image reads its stream as long as it lives, so it gets a copy in memory.
+            Dim ms As New MemoryStream
+            fs.CopyTo(ms)
+            Try
+                PictureBox1.Image = Image.FromStream(ms)
+            Catch ex As Exception
+                Call Awase()
+                MessageBox.Show("読み込める画像ではありません", "画像読み込み", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                Exit Sub
+            End Try
             fn = Nothing
         End Using
         yoko = PictureBox1.Width
@@ -502,7 +511,14 @@ Public Class Form1
         PictureBox2.SizeMode = PictureBoxSizeMode.AutoSize
         Dim fn As String() = CType(e.Data.GetData(DataFormats.FileDrop), String())
         Using fs As New FileStream(fn(0), FileMode.Open, FileAccess.Read)
-            PictureBox1.Image = Image.FromStream(fs)
+            Dim ms As New MemoryStream
+            fs.CopyTo(ms)
+            Try
+                PictureBox1.Image = Image.FromStream(ms)
+            Catch ex As Exception
+                MessageBox.Show("読み込める画像ではありません", "画像読み込み", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                Exit Sub
+            End Try
             fn = Nothing
         End Using
         yoko = PictureBox1.Width
@@ -983,19 +999,28 @@ Public Class Form1
             ' The extension check below decides whether the stream is read; the stream is closed
             ' either way.
             Dim stream As Stream = OpenFileDialog1.OpenFile
-            If filename.Contains("bmp") OrElse filename.Contains("jpg") OrElse filename.Contains("jpeg") OrElse filename.Contains("png") OrElse filename.Contains("gif") Then
-                PictureBox2.SizeMode = PictureBoxSizeMode.AutoSize
-                PictureBox1.Visible = True
-                PictureBox1.Image = Image.FromStream(stream)
-                Sikaku.Visible = False
-                yoko = PictureBox1.Width
-                tate = PictureBox1.Height
-                Yokox.Value = yoko
-                Tatey.Value = tate
-                PictureBox2.Image = PictureBox1.Image
-                Call Awase()
-            End If
-            stream.Close()
+            Try
+                If filename.Contains("bmp") OrElse filename.Contains("jpg") OrElse filename.Contains("jpeg") OrElse filename.Contains("png") OrElse filename.Contains("gif") Then
+                    PictureBox2.SizeMode = PictureBoxSizeMode.AutoSize
+                    PictureBox1.Visible = True
+                    ' The image reads its stream as long as it lives, so it gets a copy in memory.
+                    Dim ms As New MemoryStream
+                    stream.CopyTo(ms)
+                    PictureBox1.Image = Image.FromStream(ms)
+                    Sikaku.Visible = False
+                    yoko = PictureBox1.Width
+                    tate = PictureBox1.Height
+                    Yokox.Value = yoko
+                    Tatey.Value = tate
+                    PictureBox2.Image = PictureBox1.Image
+                    Call Awase()
+                End If
+            Catch ex As Exception
+                If st = 1 Then Call Awase()
+                MessageBox.Show("読み込める画像ではありません", "画像読み込み", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Finally
+                stream.Close()
+            End Try
         End If
         ButtonEx1.Focus()
     End Sub
