@@ -226,6 +226,7 @@ Public Class Form1
         g = Graphics.FromImage(Magnify)
         g.InterpolationMode = Quality '画質
         g.DrawImage(Source, DestRect)
+        g.Dispose()
     End Function
 
 
@@ -402,7 +403,10 @@ Public Class Form1
         ' Normal mode keeps PictureBox2 from resizing to the original when the image is assigned
         ' below, so Width and Height still hold the target size.
         PictureBox2.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Normal
+        ' The previous result is disposed here; the original in PictureBox1 is kept.
+        Dim old As Image = PictureBox2.Image
         PictureBox2.Image = PictureBox1.Image
+        If old IsNot PictureBox1.Image Then old.Dispose()
         Dim bmp As New Bitmap(PictureBox2.Width, PictureBox2.Height)
         Dim g As Graphics = Graphics.FromImage(bmp) 'メモリー上で描画
         Dim m As New Bitmap(PictureBox2.Image) '素材
