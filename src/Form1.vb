@@ -29,22 +29,21 @@ Public Class Form1
         PictureBox3.Image = Magnify(PictureBox2.Image, Drawing2D.InterpolationMode.Low) 'イメージ
 
         Dim bmp As Bitmap = New Bitmap(PictureBox3.Image)
-        Dim img As Bitmap = bmp
         Dim ext As String = Path.GetExtension(SaveFileDialog1.FileName)
         '拡張子で判別 			 '	ファイルの拡張子を、文字列に分解
         Try
             Select Case ext.ToUpper()
                 Case ".PNG"
-                    img.Save(SaveFileDialog1.FileName, ImageFormat.Png)
+                    bmp.Save(SaveFileDialog1.FileName, ImageFormat.Png)
                     '注 JPEG形式やGIF形式や BMP形式では TIFF形式アニメーションGIF や PNM PBM PGM PPM PAM といったフォーマットをサポートしていません。
                 Case ".JPEG"       '保存画像品質:通常(拡大縮小メニューあり)
-                    img.Save(SaveFileDialog1.FileName, ImageFormat.Jpeg)
+                    bmp.Save(SaveFileDialog1.FileName, ImageFormat.Jpeg)
                 Case ".JPG"        '保存画像品質:通常(拡大縮小メニューあり)
-                    img.Save(SaveFileDialog1.FileName, ImageFormat.Jpeg)
+                    bmp.Save(SaveFileDialog1.FileName, ImageFormat.Jpeg)
                 Case ".GIF"        'GIF アニメーションにはされない。
-                    img.Save(SaveFileDialog1.FileName, ImageFormat.Gif)
+                    bmp.Save(SaveFileDialog1.FileName, ImageFormat.Gif)
                 Case ".BMP"
-                    img.Save(SaveFileDialog1.FileName, ImageFormat.Bmp)
+                    bmp.Save(SaveFileDialog1.FileName, ImageFormat.Bmp)
             End Select
         Catch ex As Exception        '理由不明で保存できないときの処理
             MessageBox.Show("何らかの理由で保存できません。" + vbCr + "ペイントに貼り付けて保存して下さい。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)	 '	エラーダイアログを表示する
