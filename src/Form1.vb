@@ -990,20 +990,20 @@ Public Class Form1
     End Sub
 
     Private Sub Gzyomi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Gzyomi.Click
-        Dim filename As String
+        Dim ext As String
         OpenFileDialog1.FilterIndex = 1
         OpenFileDialog1.Filter = _
             "Image Files(*.bmp; *.jpg; *.jpeg; *.png; *.gif)|" & _
             "*.bmp ; *.jpg; *.jpeg; *.png; *.gif"
         Dim r As DialogResult = OpenFileDialog1.ShowDialog()
         If r = DialogResult.OK Then
-            filename = Path.GetExtension(OpenFileDialog1.FileName).ToLower
+            ext = Path.GetExtension(OpenFileDialog1.FileName).ToLower
 
             ' The extension check below decides whether the stream is read; the stream is closed
             ' either way.
             Dim stream As Stream = OpenFileDialog1.OpenFile
             Try
-                If filename.Contains("bmp") OrElse filename.Contains("jpg") OrElse filename.Contains("jpeg") OrElse filename.Contains("png") OrElse filename.Contains("gif") Then
+                If ext.Contains("bmp") OrElse ext.Contains("jpg") OrElse ext.Contains("jpeg") OrElse ext.Contains("png") OrElse ext.Contains("gif") Then
                     PictureBox2.SizeMode = PictureBoxSizeMode.AutoSize
                     PictureBox1.Visible = True
                     ' The image reads its stream as long as it lives, so it gets a copy in memory.
