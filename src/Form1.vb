@@ -326,18 +326,14 @@ Public Class Form1
         Setumei.Visible = False
     End Sub
 
-    Private Sub Sikaku_MouseDown(ByVal sender As Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Sikaku.MouseDown
-        Dim X As Single = eventArgs.X
-        Dim Y As Single = eventArgs.Y
-        MX = X
-        MY = Y
+    Private Sub Sikaku_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Sikaku.MouseDown
+        MX = e.X
+        MY = e.Y
         skp = 1
         PictureBox2.SizeMode = PictureBoxSizeMode.StretchImage
     End Sub
 
-    Private Sub Sikaku_MouseMove(ByVal sender As Object, ByVal EventArgs As System.Windows.Forms.MouseEventArgs) Handles Sikaku.MouseMove
-        Dim X As Single = EventArgs.X
-        Dim Y As Single = EventArgs.Y
+    Private Sub Sikaku_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Sikaku.MouseMove
         ' MX and MY are set on MouseDown and cleared on MouseUp and MouseLeave, so a move counts
         ' as a drag only between them. A press at X = 0 or Y = 0 inside the handle does not start
         ' a drag.
@@ -345,7 +341,7 @@ Public Class Form1
             CheckBox1.Visible = True
             ' Handle position plus the cursor's movement since the press, so the handle keeps the
             ' offset at which it was grabbed.
-            Dim pXy As Int16 = Sikaku.Left + X - MX
+            Dim pXy As Int16 = Sikaku.Left + e.X - MX
             If CheckBox1.Checked = True Then '縦横比維持
                 ' Locked: only horizontal movement counts and the height follows the ratio. Both
                 ' sides must stay at 8 or more, or the handle does not move.
@@ -364,7 +360,7 @@ Public Class Form1
                     Yokox.Value = PictureBox2.Width
                     Sikaku.Left = pXy
                 End If
-                Dim pYy As Int16 = Sikaku.Top + Y - MY
+                Dim pYy As Int16 = Sikaku.Top + e.Y - MY
                 If pYy - Panel1.Top >= 8 Then
                     PictureBox2.Height = pYy - Panel1.Top
                     Tatey.Value = PictureBox2.Height
@@ -876,11 +872,9 @@ Public Class Form1
         Me.Cursor = System.Windows.Forms.Cursors.Default
     End Sub
 
-    Private Sub Sikakum_MouseDown(ByVal sender As Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Sikakum.MouseDown
-        Dim X As Single = eventArgs.X
-        Dim Y As Single = eventArgs.Y
-        MX = X
-        MY = Y
+    Private Sub Sikakum_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Sikakum.MouseDown
+        MX = e.X
+        MY = e.Y
         skp = 1
 
 
@@ -889,13 +883,11 @@ Public Class Form1
         PictureBox2.SizeMode = PictureBoxSizeMode.StretchImage
     End Sub
 
-    Private Sub Sikakum_MouseMove(ByVal sender As Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Sikakum.MouseMove
-        Dim X As Single = eventArgs.X
-        Dim Y As Single = eventArgs.Y
+    Private Sub Sikakum_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Sikakum.MouseMove
         If MX > 0 And MY > 0 Then
             CheckBox1.Visible = True
 
-            Dim pXy As Int16 = Sikakum.Left + X - MX
+            Dim pXy As Int16 = Sikakum.Left + e.X - MX
 
             ' This handle changes the width only, so it does nothing while the ratio is locked.
             If CheckBox1.Checked = False Then
@@ -918,13 +910,11 @@ Public Class Form1
             Setumei.Top = Sikakum.Top + 30
         End If
     End Sub
-    Private Sub Sikakud_MouseMove(ByVal sender As Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Sikakud.MouseMove
-        Dim X As Single = eventArgs.X
-        Dim Y As Single = eventArgs.Y
+    Private Sub Sikakud_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Sikakud.MouseMove
         If MX > 0 And MY > 0 Then
             CheckBox1.Visible = True
             If CheckBox1.Checked = False Then
-                Dim pYy As Int16 = Sikakud.Top + Y - MY
+                Dim pYy As Int16 = Sikakud.Top + e.Y - MY
                 If pYy - Panel1.Top >= 8 Then
                     PictureBox2.Height = pYy - Panel1.Top
                     Tatey.Value = PictureBox2.Height
@@ -942,11 +932,9 @@ Public Class Form1
             Setumei.Top = Sikakud.Top + 30
         End If
     End Sub
-    Private Sub Sikakud_MouseDown(ByVal sender As Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Sikakud.MouseDown
-        Dim X As Single = eventArgs.X
-        Dim Y As Single = eventArgs.Y
-        MX = X
-        MY = Y
+    Private Sub Sikakud_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Sikakud.MouseDown
+        MX = e.X
+        MY = e.Y
         skp = 1
         PictureBox2.SizeMode = PictureBoxSizeMode.StretchImage
     End Sub
