@@ -560,31 +560,31 @@ Public Class Form1
                     Cbcopy()
                 Else
                     If ButtonEx1.Focused = True Then
-                        Dim chECK As Integer = 0
+                        Dim arrowKey As Integer = 0
                         If e.KeyCode = Keys.Left Then
-                            chECK = 1
+                            arrowKey = 1
                             ty = 1
                             Yokox.Value = Yokox.Value - 1
                         End If
                         If e.KeyCode = Keys.Right Then
-                            chECK = 1
+                            arrowKey = 1
                             ty = 1
                             Yokox.Value = Yokox.Value + 1
                         End If
                         If e.KeyCode = Keys.Down Then
-                            chECK = 1
+                            arrowKey = 1
                             ty = 2
                             Tatey.Value = Tatey.Value + 1
 
                         End If
                         If e.KeyCode = Keys.Up Then
-                            chECK = 1
+                            arrowKey = 1
                             ty = 2
                             Tatey.Value = Tatey.Value - 1
                         End If
                         ' The handles are placed again here because a key changes the size without
                         ' a drag.
-                        If chECK = 1 Then
+                        If arrowKey = 1 Then
                             Sikaku.Left = Panel1.Left + PictureBox2.Width
                             Sikaku.Top = Panel1.Top + PictureBox2.Height
 
@@ -737,7 +737,7 @@ Public Class Form1
 
 #Region " メニュー "
 
-    Private Sub Gzcopy_MouseLeave_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles Gzcopy.MouseLeave
+    Private Sub Gzcopy_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Gzcopy.MouseLeave
         Setumei.Visible = False
     End Sub
 
