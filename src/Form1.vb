@@ -102,8 +102,6 @@ Public Class Form1
             PictureBox2.Top = 0
             Sikaku.Left = Panel1.Left + PictureBox2.Width
             Sikaku.Top = Panel1.Top + PictureBox2.Height
-            Sikaku.Left = Panel1.Left + PictureBox2.Width
-            Sikaku.Top = Panel1.Top + PictureBox2.Height
 
             Sikakum.Left = Panel1.Left + PictureBox2.Width
             Sikakum.Top = Panel1.Top + (PictureBox2.Height / 2) - 5
@@ -149,9 +147,6 @@ Public Class Form1
             PictureBox2.Height = Convert.ToInt32(Tatey.Value)
             PictureBox2.Left = 0
             PictureBox2.Top = 0
-            Sikaku.Left = Panel1.Left + PictureBox2.Width
-            Sikaku.Top = Panel1.Top + PictureBox2.Height
-
             Sikaku.Left = Panel1.Left + PictureBox2.Width
             Sikaku.Top = Panel1.Top + PictureBox2.Height
             Sikakum.Left = Panel1.Left + PictureBox2.Width
@@ -715,8 +710,6 @@ Public Class Form1
         Panel1.HorizontalScroll.Value = 0
         PictureBox2.Left = 0
         PictureBox2.Top = 0
-        Sikaku.Left = Panel1.Left + PictureBox2.Width
-        Sikaku.Top = Panel1.Top + PictureBox2.Height
         Sikaku.Left = Panel1.Left + PictureBox2.Width
         Sikaku.Top = Panel1.Top + PictureBox2.Height
         Sikakum.Left = Panel1.Left + PictureBox2.Width
